@@ -1,0 +1,36 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class ucMainMenu
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl 覆寫 Dispose 以清除元件清單。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    '為 Windows Form 設計工具的必要項
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+
+    '注意: 以下為 Windows Form 設計工具所需的程序
+    '可以使用 Windows Form 設計工具進行修改。
+    '請不要使用程式碼編輯器進行修改。
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        '
+        'ucMainMenu
+        '
+        Me.BackColor = System.Drawing.Color.White
+        Me.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Name = "ucMainMenu"
+        Me.Size = New System.Drawing.Size(112, 384)
+
+    End Sub
+
+End Class

@@ -1,0 +1,107 @@
+Namespace ImportEmail
+Partial Public Class frmBase
+
+    ''' <summary>
+    ''' Raised only when SetInfo is set; derived wizard steps handle these events rather than the
+    ''' buttons themselves.
+    ''' </summary>
+    Protected Event ClickPriorButton(ByVal sender As Object)
+    Protected Event ClickStopButton(ByVal sender As Object)
+    Protected Event ClickNextButton(ByVal sender As Object)
+
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+    End Sub
+
+    Private Sub frmBase_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Sets the outer size, overriding the client size set in the designer.
+        Me.Size = New Size(500, 320)
+        Me.Text = "匯入精靈 " & Me.Text
+    End Sub
+
+    ''' <summary>
+    ''' Returns False while no SetInfo is assigned, which suppresses every step event.
+    ''' </summary>
+    Private Function BeforeButtonClick() As Boolean
+        If Me.SetInfo Is Nothing Then
+            Return False
+        End If
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Yes is set before the event so a handler can replace it. Otherwise Prior and Next both leave
+    ''' Yes.
+    ''' </summary>
+    Private Sub butPrior_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butPrior.Click
+        Me.DialogResult = Windows.Forms.DialogResult.Yes
+        If Me.BeforeButtonClick Then
+            RaiseEvent ClickPriorButton(sender)
+        End If
+
+    End Sub
+
+    Private Sub butNext_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butNext.Click
+        Me.DialogResult = Windows.Forms.DialogResult.Yes
+        If Me.BeforeButtonClick Then
+            RaiseEvent ClickNextButton(sender)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' butStop has DialogResult Cancel, so on a modal form the click closes it unless the result is
+    ''' reset to None.
+    ''' </summary>
+    Private Sub butStop_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butStop.Click
+        ' Without SetInfo the form closes with no confirmation and no event.
+        If Me.BeforeButtonClick Then
+            If MessageBox.Show("您確定要取消執行匯入精靈 ?", "訊息", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = DialogResult.No Then
+                Me.DialogResult = Windows.Forms.DialogResult.None
+                Exit Sub
+            Else
+                RaiseEvent ClickStopButton(sender)
+            End If
+        End If
+        Me.Close()
+
+    End Sub
+
+    Protected Sub SetButtonEnabled(ByVal isPrior As Boolean, ByVal isOK As Boolean, ByVal isCancel As Boolean)
+        Me.butPrior.Enabled = isPrior
+        Me.butNext.Enabled = isOK
+        Me.butStop.Enabled = isCancel
+    End Sub
+
+    Protected WriteOnly Property NextButtonText() As String
+        Set(ByVal Value As String)
+            Me.butNext.Text = Value
+        End Set
+    End Property
+
+    Public Property ActionForm() As Type
+        Get
+            Return Me._ActionForm
+        End Get
+        Set(ByVal Value As Type)
+            Me._ActionForm = Value
+        End Set
+    End Property
+
+    Public Property SetInfo() As SettingInfo
+        Get
+            Return Me._SetInfo
+        End Get
+        Set(ByVal Value As SettingInfo)
+            Me._SetInfo = Value
+        End Set
+    End Property
+
+
+    Private _ActionForm As Type
+    Private _SetInfo As SettingInfo
+End Class
+End Namespace
