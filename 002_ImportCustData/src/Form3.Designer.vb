@@ -239,7 +239,7 @@ Partial Class Form3
         'Line1
         '
         Me.Line1.ForeColor = System.Drawing.SystemColors.ControlDark
-        Me.Line1.LineStyle = eDmMaster.WinControls.LineStyle.Sunken
+        Me.Line1.LineStyle = eDmMaster.WinControls.LineStyle.SingleShadow
         Me.Line1.Location = New System.Drawing.Point(16, 288)
         Me.Line1.Name = "Line1"
         Me.Line1.ShdowColor = System.Drawing.Color.White

@@ -1,5 +1,5 @@
 Partial Public Class frmMain
-    Inherits jalroNex.ImportBase.frmImportBase
+    Inherits eDmMaster.WinControls.frmMainBase
 
     '提供 dispose 覆寫追蹤元件清單
     '到適當處以確定元件已被釋放

@@ -70,7 +70,7 @@ Partial Public Class frmBase
         'Line1
         '
         Me.Line1.ForeColor = System.Drawing.SystemColors.ControlDark
-        Me.Line1.LineStyle = eDmMaster.WinControls.LineStyle.Inset
+        Me.Line1.LineStyle = eDmMaster.WinControls.LineStyle.SingleShadow
         Me.Line1.Location = New System.Drawing.Point(8, 256)
         Me.Line1.Name = "Line1"
         Me.Line1.ShdowColor = System.Drawing.Color.White

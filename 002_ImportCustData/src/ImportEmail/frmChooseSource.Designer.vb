@@ -1,6 +1,6 @@
 Namespace ImportEmail
 Partial Class frmChooseSource
-    Inherits ImportBase.Components.UI.frmBase
+    Inherits frmBase
 
     'Form overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)

@@ -1,7 +1,7 @@
 Imports MyXPButton
 Namespace ImportEmail
 Partial Class frmExcel1
-    Inherits ImportBase.Components.UI.frmBase
+    Inherits frmBase
 
     'Form overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
