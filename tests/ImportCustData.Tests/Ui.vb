@@ -60,6 +60,13 @@ Public Class Ui
         End Try
     End Function
 
+    Public Shared Sub Drive(ByVal blocking As Action)
+        Drive(Function()
+                  blocking()
+                  Return True
+              End Function)
+    End Sub
+
     Public Shared Function Ctl(ByVal f As Control, ByVal name As String) As Object
         Return f.Controls.Find(name, True)(0)
     End Function
