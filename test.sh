@@ -6,6 +6,11 @@ cd "$(dirname "$0")"
 bash install.sh
 data=$(mktemp -d)/data
 bash stubs/SqlServer/start.sh "$data"
-trap 'kill "$(cat "$data/server.pid")" 2>/dev/null || true' EXIT
-export FONTCONFIG_FILE=$PWD/fonts.conf
-xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test ImportCustData.slnx --no-build -nologo
+n=90
+while [ -e /tmp/.X$n-lock ]; do n=$((n + 1)); done
+Xvfb :$n -screen 0 1280x1024x24 -nolisten tcp >/dev/null 2>&1 &
+xvfb=$!
+trap 'kill "$(cat "$data/server.pid")" $xvfb 2>/dev/null || true' EXIT
+export DISPLAY=:$n FONTCONFIG_FILE=$PWD/fonts.conf
+for i in $(seq 1 50); do xdpyinfo >/dev/null 2>&1 && break; sleep 0.2; done
+dotnet test ImportCustData.slnx --no-build -nologo

@@ -19,7 +19,7 @@ Public Class Helper
         Dim dr As DialogResult
         Dim Form As frmBase = New frmChooseSource
         Form.SetInfo = info
-        dr = ShowPage(Form)
+        dr = Form.ShowDialog
         While dr = DialogResult.Yes
             ' Reset first, so a missing next page or a failed creation ends the loop as Cancel.
             dr = DialogResult.Cancel
@@ -32,7 +32,7 @@ Public Class Helper
                 ' and derive from frmBase.
                 Form = DirectCast(asm.CreateInstance(t.FullName), frmBase)
                 Form.SetInfo = info
-                dr = ShowPage(Form)
+                dr = Form.ShowDialog
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
                 Exit While
@@ -44,22 +44,6 @@ Public Class Helper
         End Select
 
         Return False
-    End Function
-
-    ''' <summary>
-    ''' Shows a page until one of its buttons leaves a result. The page is not shown modally:
-    ''' Mono closes a modal form as soon as a button sets its DialogResult, before the page's
-    ''' handler can set None to stay on it.
-    ''' </summary>
-    Private Function ShowPage(ByVal page As frmBase) As DialogResult
-        page.Show()
-        Do While page.DialogResult = DialogResult.None AndAlso page.Visible
-            Application.DoEvents()
-            System.Threading.Thread.Sleep(20)
-        Loop
-        If page.DialogResult = DialogResult.None Then Return DialogResult.Cancel
-        page.Close()
-        Return page.DialogResult
     End Function
 
 End Class

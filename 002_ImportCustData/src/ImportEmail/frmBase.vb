@@ -15,6 +15,30 @@ Partial Public Class frmBase
         'This call is required by the Windows Form Designer.
         InitializeComponent()
 
+        ' Mono closes a modal form as soon as a button's DialogResult is set, before butStop_Click
+        ' can ask; the handler leaves Cancel by closing the form itself.
+        Me.butStop.DialogResult = Windows.Forms.DialogResult.None
+    End Sub
+
+    ''' <summary>
+    ''' Mono also closes a modal form as soon as its DialogResult is set, so while Prior or Next is
+    ''' handled the result is only noted, and set once the step's handler has had its say.
+    ''' </summary>
+    Public Shadows Property DialogResult() As DialogResult
+        Get
+            Return If(_handling, _result, MyBase.DialogResult)
+        End Get
+        Set(ByVal Value As DialogResult)
+            If _handling Then _result = Value Else MyBase.DialogResult = Value
+        End Set
+    End Property
+
+    Private _handling As Boolean
+    Private _result As DialogResult
+
+    Private Sub EndHandling()
+        _handling = False
+        MyBase.DialogResult = _result
     End Sub
 
     Private Sub frmBase_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -38,23 +62,26 @@ Partial Public Class frmBase
     ''' Yes.
     ''' </summary>
     Private Sub butPrior_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butPrior.Click
+        _handling = True
         Me.DialogResult = Windows.Forms.DialogResult.Yes
         If Me.BeforeButtonClick Then
             RaiseEvent ClickPriorButton(sender)
         End If
-
+        EndHandling()
     End Sub
 
     Private Sub butNext_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butNext.Click
+        _handling = True
         Me.DialogResult = Windows.Forms.DialogResult.Yes
         If Me.BeforeButtonClick Then
             RaiseEvent ClickNextButton(sender)
         End If
+        EndHandling()
     End Sub
 
     ''' <summary>
-    ''' butStop has DialogResult Cancel, so on a modal form the click closes it unless the result is
-    ''' reset to None.
+    ''' The constructor clears butStop's DialogResult, so No keeps the page and Yes closes it with
+    ''' Cancel through Me.Close.
     ''' </summary>
     Private Sub butStop_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butStop.Click
         ' Without SetInfo the form closes with no confirmation and no event.

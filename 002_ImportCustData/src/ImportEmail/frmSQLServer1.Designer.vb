@@ -115,18 +115,18 @@ Partial Class frmSQLServer1
         '
         'rdoWindowsAuth
         '
-        Me.rdoWindowsAuth.Checked = True
         Me.rdoWindowsAuth.Font = New System.Drawing.Font("新細明體", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(136, Byte))
         Me.rdoWindowsAuth.Location = New System.Drawing.Point(16, 24)
         Me.rdoWindowsAuth.Name = "rdoWindowsAuth"
         Me.rdoWindowsAuth.Size = New System.Drawing.Size(200, 20)
         Me.rdoWindowsAuth.TabIndex = 0
-        Me.rdoWindowsAuth.TabStop = True
+        Me.rdoWindowsAuth.TabStop = False
         Me.rdoWindowsAuth.Text = "Windows 驗證"
         '
         'rdoSQLServerAuth
         '
         Me.rdoSQLServerAuth.Font = New System.Drawing.Font("新細明體", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(136, Byte))
+        Me.rdoSQLServerAuth.Checked = True
         Me.rdoSQLServerAuth.Location = New System.Drawing.Point(16, 48)
         Me.rdoSQLServerAuth.Name = "rdoSQLServerAuth"
         Me.rdoSQLServerAuth.Size = New System.Drawing.Size(200, 20)
@@ -145,7 +145,6 @@ Partial Class frmSQLServer1
         '
         'txtLoginUser
         '
-        Me.txtLoginUser.Enabled = False
         Me.txtLoginUser.Location = New System.Drawing.Point(128, 72)
         Me.txtLoginUser.Name = "txtLoginUser"
         Me.txtLoginUser.Size = New System.Drawing.Size(184, 22)
@@ -164,7 +163,6 @@ Partial Class frmSQLServer1
         '
         'txtPassword
         '
-        Me.txtPassword.Enabled = False
         Me.txtPassword.Location = New System.Drawing.Point(128, 100)
         Me.txtPassword.Name = "txtPassword"
         Me.txtPassword.PasswordChar = "*"c
