@@ -10,6 +10,6 @@ if ! (exec 3<>/dev/tcp/127.0.0.1/1433) 2>/dev/null; then
   started=$(cat stubs/SqlServer/data/server.pid)
 fi
 trap '[ -z "$started" ] || kill "$started"' EXIT
-export FONTCONFIG_FILE=$PWD/fonts.conf MONO_HELP_VIEWER=xchm
+export FONTCONFIG_FILE=$PWD/fonts.conf MONO_HELP_VIEWER=xchm LANG=${LANG:-C.UTF-8}
 cd 002_ImportCustData/src/bin/Debug/net48
 if [ -n "${DISPLAY:-}" ]; then mono ImportCustData.exe; else xvfb-run -a -s "-screen 0 1280x1024x24" mono ImportCustData.exe; fi

@@ -1,16 +1,15 @@
 #!/usr/bin/env bash
 # Installs and builds, starts the SQL Server stand-in on a fresh data folder and runs all the
-# tests under Xvfb.
+# tests under Xvfb, on a display it picks itself, in a UTF-8 locale.
 set -euo pipefail
 cd "$(dirname "$0")"
 bash install.sh
 data=$(mktemp -d)/data
 bash stubs/SqlServer/start.sh "$data"
-n=90
-while [ -e /tmp/.X$n-lock ]; do n=$((n + 1)); done
-Xvfb :$n -screen 0 1280x1024x24 -nolisten tcp >/dev/null 2>&1 &
+Xvfb -displayfd 3 -screen 0 1280x1024x24 -nolisten tcp 3>"$data/display" 2>"$data/xvfb.log" &
 xvfb=$!
 trap 'kill "$(cat "$data/server.pid")" $xvfb 2>/dev/null || true' EXIT
-export DISPLAY=:$n FONTCONFIG_FILE=$PWD/fonts.conf
-for i in $(seq 1 50); do xdpyinfo >/dev/null 2>&1 && break; sleep 0.2; done
+for i in $(seq 1 50); do [ -s "$data/display" ] && break; sleep 0.2; done
+export DISPLAY=:$(cat "$data/display") FONTCONFIG_FILE=$PWD/fonts.conf LC_ALL=C.UTF-8
+xdpyinfo >/dev/null || { cat "$data/xvfb.log"; exit 1; }
 dotnet test ImportCustData.slnx --no-build -nologo
