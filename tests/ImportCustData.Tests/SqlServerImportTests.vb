@@ -30,6 +30,12 @@ Public Class SqlServerImportTests
         Assert.Equal("Import2026", CType(Ui.Ctl(again, "txtPassword"), TextBox).Text)
         Assert.True(CType(Ui.Ctl(again, "rdoSQLServerAuth"), RadioButton).Checked)
         again.Close()
+
+        info.List("ConnectionString") = "server=127.0.0.1;database=SampleSource;"
+        Dim closed As New frmSQLServer1 With {.SetInfo = info}
+        closed.Show()
+        Assert.Equal("SampleSource", CType(Ui.Ctl(closed, "txtDataBase"), TextBox).Text)
+        closed.Close()
     End Sub
 
     <Fact>

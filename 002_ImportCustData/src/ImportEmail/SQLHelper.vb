@@ -75,6 +75,8 @@ Public Class SQLHelper
         Dim index As Integer
         For Each pair As String In pairs
             index = pair.IndexOf("=")
+            ' A part with no "=", such as the empty one after a closing ";", names nothing.
+            If index < 0 Then Continue For
             ' TrimStart lets keys written after "; " still match, which is the separator
             ' GetConnectionString produces.
             Dim key As String = pair.Substring(0, index).TrimStart()
