@@ -3,6 +3,7 @@
 ' Microsoft.Data.Sqlite; T-SQL is translated where SQLite needs it. Procedures made by
 ' CREATE PROCEDURE are kept in the table __procedures of their database and run with their
 ' parameters bound by name. sysobjects/syscolumns are temporary views over sqlite_master.
+' Every table is in schema dbo (id 1), so a dbo. qualifier is dropped before SQLite sees it.
 Imports System.IO
 Imports System.Text
 Imports System.Text.RegularExpressions
@@ -60,7 +61,8 @@ Public Class Database
         conn = New SqliteConnection(cs.ToString())
         conn.Open()
         Run("CREATE TABLE IF NOT EXISTS __procedures (name TEXT PRIMARY KEY COLLATE NOCASE, params TEXT, body TEXT)")
-        Run("CREATE TEMP VIEW IF NOT EXISTS sysobjects AS SELECT CAST(rowid AS INTEGER) AS id, name, 'U' AS xtype " &
+        conn.CreateFunction("SCHEMA_NAME", Function(id As Long) If(id = 1, "dbo", Nothing))
+        Run("CREATE TEMP VIEW IF NOT EXISTS sysobjects AS SELECT CAST(rowid AS INTEGER) AS id, name, 'U' AS xtype, 1 AS uid " &
             "FROM main.sqlite_master WHERE type = 'table' AND name NOT LIKE 'sqlite%' AND name <> '__procedures'")
         Run("CREATE TEMP VIEW IF NOT EXISTS syscolumns AS SELECT o.id AS id, c.name AS name " &
             "FROM sysobjects o JOIN pragma_table_info(o.name, 'main') c")
@@ -209,9 +211,10 @@ Public Class Database
         Return res
     End Function
 
-    ''' <summary>Makes T-SQL table definitions fit SQLite: text columns compare ignoring case as
-    ''' under the server's _CI_ collation, and (max) sizes go.</summary>
+    ''' <summary>Drops dbo. qualifiers and makes T-SQL table definitions fit SQLite: text columns
+    ''' compare ignoring case as under the server's _CI_ collation, and (max) sizes go.</summary>
     Private Shared Function Translate(sql As String) As String
+        sql = Regex.Replace(sql, "(?:\[dbo\]|\bdbo)\.(?=[\[\w])", "", RegexOptions.IgnoreCase)
         If Not Regex.IsMatch(sql, "^\s*CREATE\s+TABLE\b", RegexOptions.IgnoreCase) Then Return sql
         sql = Regex.Replace(sql, "\bCOLLATE\s+\w+_CI_\w*", "COLLATE NOCASE", RegexOptions.IgnoreCase)
         sql = Regex.Replace(sql, "\bCOLLATE\s+\w+_(CS|BIN\d?)\w*", "COLLATE BINARY", RegexOptions.IgnoreCase)

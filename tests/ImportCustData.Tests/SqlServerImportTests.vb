@@ -61,7 +61,7 @@ Public Class SqlServerImportTests
                                               map(f, "cboCustomerID", "ClientNo")
                                               map(f, "cboCustomerName", "ClientName")
                                               map(f, "cboTEL1", "Phone")
-                                              map(f, "cboTEL2", "Fax")
+                                              map(f, "cboTEL2", "Fax No")
                                               map(f, "cboMobile", "CellPhone")
                                               map(f, "cboEmail", "MailAddr")
                                               map(f, "cboAddress1", "Addr")
@@ -80,6 +80,7 @@ Public Class SqlServerImportTests
         Assert.Equal("王小明", Db.Scalar("SELECT CustomerName FROM Customer WHERE CustomerID = @p0", "C001"))
         Assert.Equal("台北市信義區松仁路100號", Db.Scalar("SELECT Address1 FROM Customer WHERE CustomerID = @p0", "C001"))
         Assert.Equal("0912345678", Db.Scalar("SELECT Mobile FROM Customer WHERE CustomerID = @p0", "C001"))
+        Assert.Equal("02-2345-6790", Db.Scalar("SELECT TEL2 FROM Customer WHERE CustomerID = @p0", "C001"))
 
         Assert.True(import())
         Assert.Equal("共計完成匯入客戶資料 :  0 筆資料", result)

@@ -34,7 +34,7 @@ Partial Public Class frmAccess3
 
     ''' <summary>
     ''' Needs SetInfo with "ConnectionString" and "Table" entries. Each field setting is a column
-    ''' expression spliced verbatim into the SELECT.
+    ''' name, bracketed in the SELECT like the table.
     ''' </summary>
     Private Sub TranserData()
 
@@ -71,24 +71,24 @@ Partial Public Class frmAccess3
         ' An empty optional field becomes the literal '', so the column still exists. For example,
         ' TEL2 = "" gives '' AS [TEL2]. CustomerID, CustomerName and Email have no fallback and
         ' must be non-empty.
-        new_TEL1 = IIf(old_TEL1 = "", "''", old_TEL1)
-        new_TEL2 = IIf(old_TEL2 = "", "''", old_TEL2)
-        new_Mobile = IIf(old_Mobile = "", "''", old_Mobile)
-        new_Address1 = IIf(old_Address1 = "", "''", old_Address1)
-        new_Address2 = IIf(old_Address2 = "", "''", old_Address2)
+        new_TEL1 = IIf(old_TEL1 = "", "''", "[" & old_TEL1 & "]")
+        new_TEL2 = IIf(old_TEL2 = "", "''", "[" & old_TEL2 & "]")
+        new_Mobile = IIf(old_Mobile = "", "''", "[" & old_Mobile & "]")
+        new_Address1 = IIf(old_Address1 = "", "''", "[" & old_Address1 & "]")
+        new_Address2 = IIf(old_Address2 = "", "''", "[" & old_Address2 & "]")
 
         Dim str As New StringBuilder
 
         ' The aliases give fixed column names whatever the source columns are called.
-        str.Append("SELECT " & old_CstID & " AS [CustomerID] , ")
-        str.Append(old_CstName & " AS [CustomerName], ")
+        str.Append("SELECT [" & old_CstID & "] AS [CustomerID] , ")
+        str.Append("[" & old_CstName & "] AS [CustomerName], ")
         str.Append(new_TEL1 & " AS [TEL1], ")
         str.Append(new_TEL2 & " AS [TEL2], ")
         str.Append(new_Mobile & " AS [Mobile], ")
-        str.Append(old_Email & " AS [Email], ")
+        str.Append("[" & old_Email & "] AS [Email], ")
         str.Append(new_Address1 & " AS [Address1], ")
         str.Append(new_Address2 & " AS [Address2]  ")
-        str.Append("FROM " & sTable & " ")
+        str.Append("FROM [" & sTable.Replace("[", "").Replace("]", "") & "] ")
 
         Dim strCom As String = str.ToString()
         Dim dataAdapt As New OleDb.OleDbDataAdapter(strCom, objConnection)

@@ -47,9 +47,9 @@ Namespace ImportEmail
             SetInfo.Address2 = dr(0).ToString
 
             dr = cbxTable.SelectedItem
-            ' Column 1 is the table name (the query selects id, name); the name is stored, not the
-            ' id.
-            Dim strTable As String = dr(1).ToString
+            ' Columns 1 and 2 are the table name and its schema (the query selects id, name, owner);
+            ' the bracketed, schema-qualified name is stored, not the id.
+            Dim strTable As String = "[" & dr(2).ToString & "].[" & dr(1).ToString & "]"
 
             ' Coming back to this step and pressing Next again finds Table already set, so it is
             ' updated in place to keep a single entry.
@@ -76,7 +76,7 @@ Namespace ImportEmail
             Dim conn As New SqlConnection(connectionString)
 
             ' define a SQL statment for the Select command
-            Dim strSQL As String = "SELECT id, name FROM sysobjects WHERE " & _
+            Dim strSQL As String = "SELECT id, name, SCHEMA_NAME(uid) AS owner FROM sysobjects WHERE " & _
                                         "xtype='U' ORDER BY sysobjects.name"
 
             ' next, define a data adapter for the "sysobjects" table

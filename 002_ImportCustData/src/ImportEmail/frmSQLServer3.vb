@@ -36,21 +36,23 @@ Public Class frmSQLServer3
 
         ' An unmapped optional column becomes the literal '' so the SELECT still yields an
         ' empty-string column. CustomerName and Email get no such default, so they must be mapped.
-        TEL1 = IIf(TEL1 = "", "''", TEL1)
-        TEL2 = IIf(TEL2 = "", "''", TEL2)
-        Mobile = IIf(Mobile = "", "''", Mobile)
-        Address1 = IIf(Address1 = "", "''", Address1)
-        Address2 = IIf(Address2 = "", "''", Address2)
+        ' Column names are bracketed, so names with spaces or reserved words still select.
+        TEL1 = IIf(TEL1 = "", "''", "[" & TEL1 & "]")
+        TEL2 = IIf(TEL2 = "", "''", "[" & TEL2 & "]")
+        Mobile = IIf(Mobile = "", "''", "[" & Mobile & "]")
+        Address1 = IIf(Address1 = "", "''", "[" & Address1 & "]")
+        Address2 = IIf(Address2 = "", "''", "[" & Address2 & "]")
 
         Dim SqlString As New System.Text.StringBuilder()
-        SqlString.Append("SELECT " & CustomerID & " AS [CustomerID] , ")
-        SqlString.Append(CustomerName & " AS [CustomerName], ")
+        SqlString.Append("SELECT [" & CustomerID & "] AS [CustomerID] , ")
+        SqlString.Append("[" & CustomerName & "] AS [CustomerName], ")
         SqlString.Append(TEL1 & " AS [TEL1], ")
         SqlString.Append(TEL2 & " AS [TEL2], ")
         SqlString.Append(Mobile & " AS [Mobile], ")
-        SqlString.Append(Email & " AS [Email], ")
+        SqlString.Append("[" & Email & "] AS [Email], ")
         SqlString.Append(Address1 & " AS [Address1], ")
         SqlString.Append(Address2 & " AS [Address2]  ")
+        ' Table is stored as [schema].[name].
         SqlString.Append("FROM " & Tablename & " ")
         QuerySQL = SqlString.ToString
 
