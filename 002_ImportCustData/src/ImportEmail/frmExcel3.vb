@@ -66,8 +66,8 @@ Namespace ImportEmail
                 For i As Integer = 0 To DataSource.Rows.Count - 1
                     ' Eight slots, filled in the same order as the TargetTable columns above.
                     Dim row(7) As Object
-                    row(0) = IIf(CustomerIDCol >= 0, DataSource.Rows(i)(CustomerIDCol), "")
-                    row(1) = IIf(CustomerNameCol >= 0, DataSource.Rows(i)(CustomerNameCol), "")
+                    row(0) = If(CustomerIDCol >= 0, DataSource.Rows(i)(CustomerIDCol), "")
+                    row(1) = If(CustomerNameCol >= 0, DataSource.Rows(i)(CustomerNameCol), "")
                     If TEL1Col >= 0 Then
                         row(2) = DataSource.Rows(i)(TEL1Col)
                     Else

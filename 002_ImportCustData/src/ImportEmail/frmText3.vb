@@ -79,8 +79,8 @@ Public Class frmText3
         Tb.Columns.Add("Address2", GetType(String))
         ' Maps the chosen fields onto the column names SQLHelper expects.
         For R As Integer = 0 To J.Rows.Count - 1
-            Tb.Rows.Add(New Object() {IIf(colCustomerID >= 0, J.Rows(R).Item(colCustomerID), ""), _
-                                                        IIf(colCustomerName >= 0, J.Rows(R).Item(colCustomerName), ""), _
+            Tb.Rows.Add(New Object() {If(colCustomerID >= 0, J.Rows(R).Item(colCustomerID), ""), _
+                                                        If(colCustomerName >= 0, J.Rows(R).Item(colCustomerName), ""), _
                                                         If(colTEL1 >= 0, J.Rows(R).Item(colTEL1), ""), _
                                                         If(colTEL2 >= 0, J.Rows(R).Item(colTEL2), ""), _
                                                         If(colMobile >= 0, J.Rows(R).Item(colMobile), ""), _
