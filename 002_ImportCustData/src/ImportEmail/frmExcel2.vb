@@ -37,6 +37,11 @@ Public Class frmExcel2
         Dim CustomerID, CustomerName As String
         Dim TEL1, TEL2, Mobile, Email, Address1, Address2 As String
         Dim ci As Integer
+        ' The boxes stay unbound when the sheet could not be read.
+        If Me.cboCustomerID.SelectedValue Is Nothing Then
+            MessageBox.Show("請選擇客戶帳號的欄位", "訊息", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return False
+        End If
         CustomerID = Me.cboCustomerID.SelectedValue.ToString
         CustomerName = Me.cboCustomerName.SelectedValue.ToString
         Email = Me.cboEmail.SelectedValue.ToString
@@ -129,7 +134,7 @@ Public Class frmExcel2
             adt.Fill(ds)
         Catch ex As Exception
             ' Any fill failure is reported as a missing sheet. The method then returns with the
-            ' combo boxes and grid left unbound.
+            ' combo boxes and grid left unbound, and Next asks for the customer ID column.
             MessageBox.Show("選擇的工作表不存在", "訊息", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         End Try
