@@ -175,9 +175,12 @@ Public Class frmAccess2
 
     ''' <summary>
     ''' Changing the table name drops the column lists, so column choices from the previous table
-    ''' can't be carried on. The required checks then fail until Run is pressed again.
+    ''' can't be carried on. The required checks then fail until Run is pressed again. Leaving the
+    ''' box without a change keeps them.
     ''' </summary>
     Private Sub txtTable_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTable.Validated
+        If Not txtTable.Modified Then Exit Sub
+        txtTable.Modified = False
         cboCustomerID.DataSource = Nothing
         cboCustomerName.DataSource = Nothing
         cboTEL1.DataSource = Nothing
