@@ -16,6 +16,7 @@ Public Class AppRun
                 Dim f1Main As New frmMain
                 r = f1Main.ShowDialog()
                 f1Main.Close()
+                f1Main.Dispose()
             End While
         End If
         Application.Exit()
@@ -29,6 +30,7 @@ Public Class AppRun
             userId = CStr(frmLogin.CurrUserID)
         End If
         frmLogin.Close()
+        frmLogin.Dispose()
         Return userId
     End Function
 End Class

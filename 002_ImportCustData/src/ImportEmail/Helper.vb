@@ -20,6 +20,8 @@ Public Class Helper
         Dim Form As frmBase = New frmChooseSource
         Form.SetInfo = info
         dr = Form.ShowDialog
+        ' A page is disposed once it closes; its ActionForm stays readable.
+        Form.Dispose()
         While dr = DialogResult.Yes
             ' Reset first, so a missing next page or a failed creation ends the loop as Cancel.
             dr = DialogResult.Cancel
@@ -33,6 +35,7 @@ Public Class Helper
                 Form = DirectCast(asm.CreateInstance(t.FullName), frmBase)
                 Form.SetInfo = info
                 dr = Form.ShowDialog
+                Form.Dispose()
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
                 Exit While
