@@ -47,8 +47,8 @@ Public Class Tab
     End Sub
 
     ''' <summary>
-    ''' Draws at once with the invalid rectangle; MyBase is not called, so Invalidated handlers are
-    ''' not raised.
+    ''' Draws the whole tab at once, whatever part is invalid; MyBase is not called, so Invalidated
+    ''' handlers are not raised.
     ''' </summary>
     Protected Overrides Sub OnInvalidated(ByVal e As System.Windows.Forms.InvalidateEventArgs)
         Draw(e.InvalidRect)
@@ -72,9 +72,9 @@ Public Class Tab
             g.DrawLine(penMiddleShadow, New Point(Width - 2, 2), New Point(Width - 2, Height))
             g.DrawLine(penDarkDark, New Point(Width - 3, 0), New Point(Width - 1, 2))
         Else
-            ' The box follows the passed rectangle, a copy, not the control: a full repaint of a
-            ' 24-high tab puts its top at y=2.
-            ClipRectangle.Height -= 2
+            ' The box follows the control whatever part of it is repainted: a 24-high tab has its
+            ' top at y=2.
+            ClipRectangle = New Rectangle(0, 0, Width, Height - 2)
             g.DrawLine(penLightLight, New Point(2, Height - ClipRectangle.Height), New Point(ClipRectangle.Width - 3, Height - ClipRectangle.Height))
             g.DrawLine(penLightLight, New Point(2, Height - ClipRectangle.Height), New Point(0, Height - ClipRectangle.Height + 2))
             g.DrawLine(penLightLight, New Point(0, Height - ClipRectangle.Height + 2), New Point(0, Height - 1))

@@ -25,6 +25,9 @@ Public Class DrawingTests
             Assert.Equal(k, Argb(Snap(active), 10, 23))
             Assert.Equal({k, k, w}, Rows(Snap(inactive), 10, 3))
             Assert.Equal(w, Argb(Snap(inactive), 10, 23))
+            inactive.Invalidate(New Rectangle(0, 0, 10, 10))
+            Application.DoEvents()
+            Assert.Equal(k, Argb(Snap(inactive), 9, 20))
         End Using
     End Sub
 
