@@ -48,19 +48,22 @@ Public Class Line
 
     Private Sub DrawLine()
         Dim p As New Pen(ForeColor)
+        Dim g As Graphics = CreateGraphics()
         ' The top row is drawn for every style, so Single needs nothing more.
-        CreateGraphics.DrawLine(p, 0, 0, Width, 0)
+        g.DrawLine(p, 0, 0, Width, 0)
         Select Case _LineStyle
             Case LineStyle.Single
             Case LineStyle.Double
                 ' Leaves row y=1 empty, giving two lines with a one-pixel gap.
-                CreateGraphics.DrawLine(p, 0, 2, Width, 2)
+                g.DrawLine(p, 0, 2, Width, 2)
             Case LineStyle.SingleShadow
                 ' The pen colour is switched only after the top line is drawn, so the shadow sits
                 ' directly beneath it.
                 p.Color = _ShdowColor
-                CreateGraphics.DrawLine(p, 0, 1, Width, 1)
+                g.DrawLine(p, 0, 1, Width, 1)
         End Select
+        g.Dispose()
+        p.Dispose()
     End Sub
 End Class
 Public Class MyDataGrid
@@ -221,8 +224,9 @@ Public Class MyTab
         End If
         Dim P1, P2 As Point
         '繪制邊框
-        Dim s As SizeF = CreateGraphics.MeasureString(Text, Font)
-        With CreateGraphics
+        Dim g As Graphics = CreateGraphics()
+        Dim s As SizeF = g.MeasureString(Text, Font)
+        With g
             ' Centres the text, e.g. Width 100 and text 40 wide gives x = 30.
             .DrawString(Text, Font, b, (Width - s.Width) / 2, (Height - s.Height) / 2)
             Dim p As New Pen(_BorderColor)
@@ -241,7 +245,10 @@ Public Class MyTab
             P1 = New Point(0, Height - 1)
             P2 = New Point(Width - 2, Height - 1)
             .DrawLine(p, P1, P2)
+            p.Dispose()
         End With
+        g.Dispose()
+        b.Dispose()
     End Sub
 
     Private Sub MyTab_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove

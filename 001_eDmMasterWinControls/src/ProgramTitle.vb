@@ -32,6 +32,7 @@ Public Class ProgramTitle
         p1 = New Point(0, 0)
         p2 = New Point(Me.Width - 4, 0)
         e.Graphics.DrawLine(pen, p1, p2)
+        pen.Dispose()
 
 
         clr = Color.LightGray
@@ -39,6 +40,7 @@ Public Class ProgramTitle
         p1 = New Point(0, 0)
         p2 = New Point(0, Me.Height - 4)
         e.Graphics.DrawLine(pen, p1, p2)
+        pen.Dispose()
 
 
         clr = Color.DarkBlue
@@ -46,18 +48,21 @@ Public Class ProgramTitle
         p1 = New Point(0, Me.Height - 4)
         p2 = New Point(Me.Width - 4, Me.Height - 4)
         e.Graphics.DrawLine(pen, p1, p2)
+        pen.Dispose()
 
         clr = Color.LightSteelBlue
         pen = New Pen(clr, 1)
         p1 = New Point(1, Me.Height - 3)
         p2 = New Point(Me.Width - 3, Me.Height - 3)
         e.Graphics.DrawLine(pen, p1, p2)
+        pen.Dispose()
 
         clr = Color.LightSteelBlue
         pen = New Pen(clr, 1)
         p1 = New Point(2, Me.Height - 2)
         p2 = New Point(Me.Width - 2, Me.Height - 2)
         e.Graphics.DrawLine(pen, p1, p2)
+        pen.Dispose()
 
 
         clr = Color.DarkBlue
@@ -65,18 +70,21 @@ Public Class ProgramTitle
         p1 = New Point(Me.Width - 4, 0)
         p2 = New Point(Me.Width - 4, Me.Height - 4)
         e.Graphics.DrawLine(pen, p1, p2)
+        pen.Dispose()
 
         clr = Color.LightSteelBlue
         pen = New Pen(clr, 1)
         p1 = New Point(Me.Width - 3, 1)
         p2 = New Point(Me.Width - 3, Me.Height - 3)
         e.Graphics.DrawLine(pen, p1, p2)
+        pen.Dispose()
 
         clr = Color.LightSteelBlue
         pen = New Pen(clr, 1)
         p1 = New Point(Me.Width - 2, 2)
         p2 = New Point(Me.Width - 2, Me.Height - 2)
         e.Graphics.DrawLine(pen, p1, p2)
+        pen.Dispose()
 
     End Sub
 
@@ -92,7 +100,10 @@ Public Class ProgramTitle
         pen = New Pen(clr)
         p1 = New Point(0, Me.Height - 2)
         p2 = New Point(Me.Width, Me.Height - 2)
-        Me.CreateGraphics.DrawLine(pen, p1, p2)
+        Dim g As Graphics = Me.CreateGraphics
+        g.DrawLine(pen, p1, p2)
+        g.Dispose()
+        pen.Dispose()
     End Sub
 
     ''' <summary>
@@ -104,6 +115,7 @@ Public Class ProgramTitle
 
     Protected Overrides Sub OnMouseLeave(ByVal e As System.EventArgs)
         Me.BackColor = Color.Transparent
+        MyBase.OnMouseLeave(e)
     End Sub
 
 End Class

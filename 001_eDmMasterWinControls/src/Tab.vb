@@ -56,8 +56,8 @@ Public Class Tab
 
     Private Sub Draw(ByVal ClipRectangle As Rectangle)
         Dim BrushText As New SolidBrush(ForeColor)
-        Dim textSize As SizeF = CreateGraphics.MeasureString(Text, Font)
         Dim g As Graphics = CreateGraphics
+        Dim textSize As SizeF = g.MeasureString(Text, Font)
         ' Width 100 and text 40 wide put the text at x=30.
         g.DrawString(Text, Font, BrushText, (Width - textSize.Width) / 2, (Height - textSize.Height) / 2)
 
@@ -83,5 +83,10 @@ Public Class Tab
             g.DrawLine(penMiddleShadow, New Point(ClipRectangle.Width - 2, Height - ClipRectangle.Height + 2), New Point(ClipRectangle.Width - 2, Height))
             g.DrawLine(penDarkDark, New Point(ClipRectangle.Width - 3, Height - ClipRectangle.Height), New Point(ClipRectangle.Width - 1, Height - ClipRectangle.Height + 2))
         End If
+        g.Dispose()
+        BrushText.Dispose()
+        penLightLight.Dispose()
+        penMiddleShadow.Dispose()
+        penDarkDark.Dispose()
     End Sub
 End Class

@@ -54,18 +54,21 @@ Public Class ucBase
         p1 = New Point(ProgramTitle1.Left, PanelTitle.Height)
         p2 = New Point(_Width, PanelTitle.Height)
         e.Graphics.DrawLine(pen, p1, p2)
+        pen.Dispose()
 
         clr = Color.LightGray
         pen = New Pen(clr, 1)
         p1 = New Point(ProgramTitle1.Left, PanelTitle.Height)
         p2 = New Point(ProgramTitle1.Left, _Height)
         e.Graphics.DrawLine(pen, p1, p2)
+        pen.Dispose()
 
         clr = Color.DarkBlue
         pen = New Pen(clr, 1)
         p1 = New Point(ProgramTitle1.Left, _Height)
         p2 = New Point(_Width, _Height)
         e.Graphics.DrawLine(pen, p1, p2)
+        pen.Dispose()
 
         clr = SystemColors.Control
         Dim pixelOffset As Integer = 1
@@ -75,6 +78,7 @@ Public Class ucBase
         p1 = New Point(ProgramTitle1.Left + pixelOffset, _Height + pixelOffset)
         p2 = New Point(_Width + pixelOffset, _Height + pixelOffset)
         e.Graphics.DrawLine(pen, p1, p2)
+        pen.Dispose()
 
         pixelOffset = 2
 
@@ -83,6 +87,7 @@ Public Class ucBase
         p1 = New Point(ProgramTitle1.Left + pixelOffset, _Height + pixelOffset)
         p2 = New Point(_Width + pixelOffset, _Height + pixelOffset)
         e.Graphics.DrawLine(pen, p1, p2)
+        pen.Dispose()
 
 
         clr = Color.DarkBlue
@@ -90,6 +95,7 @@ Public Class ucBase
         p1 = New Point(_Width, PanelTitle.Height)
         p2 = New Point(_Width, _Height)
         e.Graphics.DrawLine(pen, p1, p2)
+        pen.Dispose()
 
         pixelOffset = 1
         clr = Color.LightSteelBlue
@@ -97,6 +103,7 @@ Public Class ucBase
         p1 = New Point(_Width + 1, PanelTitle.Height + pixelOffset)
         p2 = New Point(_Width + 1, _Height + pixelOffset)
         e.Graphics.DrawLine(pen, p1, p2)
+        pen.Dispose()
 
         pixelOffset = 2
         clr = Color.LightSteelBlue
@@ -104,6 +111,7 @@ Public Class ucBase
         p1 = New Point(_Width + pixelOffset, PanelTitle.Height + pixelOffset)
         p2 = New Point(_Width + pixelOffset, _Height + pixelOffset)
         e.Graphics.DrawLine(pen, p1, p2)
+        pen.Dispose()
     End Sub
 
 End Class
