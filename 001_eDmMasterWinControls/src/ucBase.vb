@@ -31,7 +31,7 @@ Public Class ucBase
     ''' Notify the main form first, since after removal Me.Parent is Nothing. Only a grandparent
     ''' whose type name matches exactly is notified.
     ''' </summary>
-    Private Sub PictureBox2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picClose.Click
+    Private Sub picClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picClose.Click
         If (Me.Parent.Parent.GetType().ToString() = "eDmMaster.frmMain") Then
             CType(Me.Parent.Parent, frmMainBase).ChildControlClose()
         End If

@@ -11,11 +11,11 @@ Public Class frmAccess1
 
     Private connectionString As String
 
-    Private Sub frmSQLServer1_ClickPriorButton(ByVal sender As System.Object) Handles Me.ClickPriorButton
+    Private Sub frmAccess1_ClickPriorButton(ByVal sender As System.Object) Handles Me.ClickPriorButton
         Me.ActionForm = GetType(frmChooseSource)
     End Sub
 
-    Private Sub frmSQLServer1_ClickNextButton(ByVal sender As System.Object) Handles Me.ClickNextButton
+    Private Sub frmAccess1_ClickNextButton(ByVal sender As System.Object) Handles Me.ClickNextButton
         ' TestConnection also rebuilds connectionString from the text box, so the value stored
         ' below is the one just tested.
         If TestConnection() Then
@@ -34,7 +34,7 @@ Public Class frmAccess1
         End If
     End Sub
 
-    Private Sub frmSQLServer1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAccess1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If SetInfo.List.Contains("ConnectionString") Then
             connectionString = SetInfo.List("ConnectionString").ToString
             ' Only the file name is taken from the stored connection string.

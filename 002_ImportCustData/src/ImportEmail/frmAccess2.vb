@@ -13,11 +13,11 @@ Public Class frmAccess2
 
 #Region " My Code "
 
-    Private Sub frmSQLServer1_ClickPriorButton(ByVal sender As Object) Handles Me.ClickPriorButton
+    Private Sub frmAccess2_ClickPriorButton(ByVal sender As Object) Handles Me.ClickPriorButton
         Me.ActionForm = GetType(frmAccess1)
     End Sub
 
-    Private Sub frmSQLServer1_ClickNextButton(ByVal sender As Object) Handles Me.ClickNextButton
+    Private Sub frmAccess2_ClickNextButton(ByVal sender As Object) Handles Me.ClickNextButton
         If BeforeNextCheck() Then
             Me.DialogResult = System.Windows.Forms.DialogResult.Yes
             Me.ActionForm = GetType(frmAccess3)
@@ -87,7 +87,7 @@ Public Class frmAccess2
 
 
     Private connectionString As String
-    Private Sub frmSQLServer2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmAccess2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.PictureBox1.Visible = False
         Me.Size = New Size(624, 432)
 

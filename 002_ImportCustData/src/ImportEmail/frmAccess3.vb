@@ -17,11 +17,11 @@ Partial Public Class frmAccess3
     ''' <summary>
     ''' Replaces the Yes result set by the base class with OK when Finish is clicked.
     ''' </summary>
-    Private Sub frmSQLServer1_ClickNextButton(ByVal sender As Object) Handles Me.ClickNextButton
+    Private Sub frmAccess3_ClickNextButton(ByVal sender As Object) Handles Me.ClickNextButton
         Me.DialogResult = DialogResult.OK
     End Sub
 
-    Private Sub frmSQLServer3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAccess3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Prior and Stop stay disabled, so this step can be neither left backwards nor cancelled.
         Me.butNext.Text = "完成"

@@ -14,11 +14,11 @@ Public Class frmExcel1
 
     Private connectionString As String
 
-    Private Sub frmSQLServer1_ClickPriorButton(ByVal sender As System.Object) Handles Me.ClickPriorButton
+    Private Sub frmExcel1_ClickPriorButton(ByVal sender As System.Object) Handles Me.ClickPriorButton
         Me.ActionForm = GetType(frmChooseSource)
     End Sub
 
-    Private Sub frmSQLServer1_ClickNextButton(ByVal sender As System.Object) Handles Me.ClickNextButton
+    Private Sub frmExcel1_ClickNextButton(ByVal sender As System.Object) Handles Me.ClickNextButton
         ' TestConnection also rebuilds connectionString from the text boxes, so the value stored
         ' below is the one just tested.
         If TestConnection() Then
@@ -43,7 +43,7 @@ Public Class frmExcel1
         End If
     End Sub
 
-    Private Sub frmSQLServer1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmExcel1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Next always stores SheetName together with ConnectionString, so both are read back here.
         If SetInfo.List.Contains("ConnectionString") Then
             connectionString = SetInfo.List("ConnectionString").ToString

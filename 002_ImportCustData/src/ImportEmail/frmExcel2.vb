@@ -16,11 +16,11 @@ Public Class frmExcel2
 
     End Sub
 
-    Private Sub frmSQLServer1_ClickPriorButton(ByVal sender As Object) Handles MyBase.ClickPriorButton
+    Private Sub frmExcel2_ClickPriorButton(ByVal sender As Object) Handles MyBase.ClickPriorButton
         Me.ActionForm = GetType(frmExcel1)
     End Sub
 
-    Private Sub frmSQLServer1_ClickNextButton(ByVal sender As Object) Handles MyBase.ClickNextButton
+    Private Sub frmExcel2_ClickNextButton(ByVal sender As Object) Handles MyBase.ClickNextButton
         If Me.BeforeNextCheck() Then
             ' Yes together with ActionForm moves to frmExcel3. None keeps this step open.
             Me.DialogResult = DialogResult.Yes
@@ -105,7 +105,7 @@ Public Class frmExcel2
         Return True
     End Function
 
-    Private Sub frmSQLServer2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmExcel2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.PictureBox1.Visible = False
         Me.Size = New Size(616, 400)
 

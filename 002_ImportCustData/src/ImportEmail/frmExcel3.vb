@@ -14,12 +14,12 @@ Namespace ImportEmail
 
         End Sub
 
-        Private Sub frmSQLServer1_ClickNextButton(ByVal sender As Object) Handles MyBase.ClickNextButton
+        Private Sub frmExcel3_ClickNextButton(ByVal sender As Object) Handles MyBase.ClickNextButton
             ' The Next button reads "完成" here, so it closes the wizard with OK.
             Me.DialogResult = DialogResult.OK
         End Sub
 
-        Private Sub frmSQLServer3_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Private Sub frmExcel3_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
             butNext.Text = "完成"
             ' Going back or stopping is disabled because this step runs the import just once.
             butPrior.Enabled = False

@@ -13,11 +13,11 @@ Namespace ImportEmail
             InitializeComponent()
         End Sub
 
-        Private Sub frmSQLServer1_ClickPriorButton(ByVal sender As Object) Handles MyBase.ClickPriorButton
+        Private Sub frmSQLServer2_ClickPriorButton(ByVal sender As Object) Handles MyBase.ClickPriorButton
             ActionForm = GetType(frmSQLServer1)
         End Sub
 
-        Private Sub frmSQLServer1_ClickNextButton(ByVal sender As Object) Handles MyBase.ClickNextButton
+        Private Sub frmSQLServer2_ClickNextButton(ByVal sender As Object) Handles MyBase.ClickNextButton
             Dim dr As DataRowView
             '將選擇的欄位資料記入 SetInfo
             dr = cboCustomerID.SelectedItem

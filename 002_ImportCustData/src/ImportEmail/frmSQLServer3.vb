@@ -2,7 +2,7 @@ Namespace ImportEmail
 Public Class frmSQLServer3
     Inherits frmBase
 
-    Private Sub frmSQLServer1_ClickNextButton(ByVal sender As Object) Handles MyBase.ClickNextButton
+    Private Sub frmSQLServer3_ClickNextButton(ByVal sender As Object) Handles MyBase.ClickNextButton
         ' "完成" (Finish) closes the wizard with OK.
         Me.DialogResult = DialogResult.OK
     End Sub

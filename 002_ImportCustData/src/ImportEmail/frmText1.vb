@@ -9,11 +9,11 @@ Public Class frmText1
 
     End Sub
 
-    Private Sub frmSQLServer1_ClickPriorButton(ByVal sender As System.Object) Handles Me.ClickPriorButton
+    Private Sub frmText1_ClickPriorButton(ByVal sender As System.Object) Handles Me.ClickPriorButton
         Me.ActionForm = GetType(frmChooseSource)
     End Sub
 
-    Private Sub frmSQLServer1_ClickNextButton(ByVal sender As System.Object) Handles Me.ClickNextButton
+    Private Sub frmText1_ClickNextButton(ByVal sender As System.Object) Handles Me.ClickNextButton
         If BeforeNextCheck() Then
             Dim delimiter As Char
             If rdoTab.Checked Then
@@ -50,7 +50,7 @@ Public Class frmText1
         End If
     End Sub
 
-    Private Sub frmSQLServer1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmText1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Next always stores QuoteText together with FilePath, so both are read back here.
         If SetInfo.List.Contains("FilePath") Then
             Me.txtFileName.Text = SetInfo.List("FilePath").ToString

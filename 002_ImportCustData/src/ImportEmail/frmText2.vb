@@ -14,11 +14,11 @@ Public Class frmText2
 
 #Region " Wizard "
 
-    Private Sub frmSQLServer1_ClickPriorButton(ByVal sender As Object) Handles Me.ClickPriorButton
+    Private Sub frmText2_ClickPriorButton(ByVal sender As Object) Handles Me.ClickPriorButton
         Me.ActionForm = GetType(frmText1)
     End Sub
 
-    Private Sub frmSQLServer1_ClickNextButton(ByVal sender As Object) Handles Me.ClickNextButton
+    Private Sub frmText2_ClickNextButton(ByVal sender As Object) Handles Me.ClickNextButton
         If BeforeNextCheck() Then
             Me.DialogResult = DialogResult.Yes
             Me.ActionForm = GetType(frmText3)
@@ -101,7 +101,7 @@ Public Class frmText2
     Dim _FilePath As String
     Dim _QuoteText As Char
 
-    Private Sub frmSQLServer2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmText2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.PictureBox1.Visible = False
         Me.Size = New Size(624, 392)
 

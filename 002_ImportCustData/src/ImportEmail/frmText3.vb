@@ -6,12 +6,12 @@ Namespace ImportEmail
 ''' Last wizard page; the import starts by itself once the page is shown.
 ''' </summary>
 Public Class frmText3
-    Private Sub frmSQLServer1_ClickNextButton(ByVal sender As Object) Handles MyBase.ClickNextButton
+    Private Sub frmText3_ClickNextButton(ByVal sender As Object) Handles MyBase.ClickNextButton
         ' OK makes Helper.Start return True.
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
-    Private Sub frmSQLServer3_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmText3_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         butNext.Text = "完成"
         ' Back and stop are disabled because the import has already run when the page appears.
         butPrior.Enabled = False
