@@ -23,64 +23,55 @@ Public Class ProgramTitle
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         MyBase.OnPaint(e)
 
-        Dim clr As System.Drawing.Color
         Dim pen As System.Drawing.Pen
         Dim p1, p2 As System.Drawing.Point
 
-        clr = Color.LightGray
-        pen = New Pen(clr, 1)
+        pen = New Pen(Color.LightGray, 1)
         p1 = New Point(0, 0)
         p2 = New Point(Me.Width - 4, 0)
         e.Graphics.DrawLine(pen, p1, p2)
         pen.Dispose()
 
 
-        clr = Color.LightGray
-        pen = New Pen(clr, 1)
+        pen = New Pen(Color.LightGray, 1)
         p1 = New Point(0, 0)
         p2 = New Point(0, Me.Height - 4)
         e.Graphics.DrawLine(pen, p1, p2)
         pen.Dispose()
 
 
-        clr = Color.DarkBlue
-        pen = New Pen(clr, 1)
+        pen = New Pen(Color.DarkBlue, 1)
         p1 = New Point(0, Me.Height - 4)
         p2 = New Point(Me.Width - 4, Me.Height - 4)
         e.Graphics.DrawLine(pen, p1, p2)
         pen.Dispose()
 
-        clr = Color.LightSteelBlue
-        pen = New Pen(clr, 1)
+        pen = New Pen(Color.LightSteelBlue, 1)
         p1 = New Point(1, Me.Height - 3)
         p2 = New Point(Me.Width - 3, Me.Height - 3)
         e.Graphics.DrawLine(pen, p1, p2)
         pen.Dispose()
 
-        clr = Color.LightSteelBlue
-        pen = New Pen(clr, 1)
+        pen = New Pen(Color.LightSteelBlue, 1)
         p1 = New Point(2, Me.Height - 2)
         p2 = New Point(Me.Width - 2, Me.Height - 2)
         e.Graphics.DrawLine(pen, p1, p2)
         pen.Dispose()
 
 
-        clr = Color.DarkBlue
-        pen = New Pen(clr, 1)
+        pen = New Pen(Color.DarkBlue, 1)
         p1 = New Point(Me.Width - 4, 0)
         p2 = New Point(Me.Width - 4, Me.Height - 4)
         e.Graphics.DrawLine(pen, p1, p2)
         pen.Dispose()
 
-        clr = Color.LightSteelBlue
-        pen = New Pen(clr, 1)
+        pen = New Pen(Color.LightSteelBlue, 1)
         p1 = New Point(Me.Width - 3, 1)
         p2 = New Point(Me.Width - 3, Me.Height - 3)
         e.Graphics.DrawLine(pen, p1, p2)
         pen.Dispose()
 
-        clr = Color.LightSteelBlue
-        pen = New Pen(clr, 1)
+        pen = New Pen(Color.LightSteelBlue, 1)
         p1 = New Point(Me.Width - 2, 2)
         p2 = New Point(Me.Width - 2, Me.Height - 2)
         e.Graphics.DrawLine(pen, p1, p2)
@@ -95,9 +86,7 @@ Public Class ProgramTitle
     Public Sub DrawTitleBgColor()
         Dim p1, p2 As System.Drawing.Point
         Dim pen As System.Drawing.Pen
-        Dim clr As System.Drawing.Color
-        clr = Color.FromArgb(202, 202, 203)
-        pen = New Pen(clr)
+        pen = New Pen(Color.FromArgb(202, 202, 203))
         p1 = New Point(0, Me.Height - 2)
         p2 = New Point(Me.Width, Me.Height - 2)
         Dim g As Graphics = Me.CreateGraphics

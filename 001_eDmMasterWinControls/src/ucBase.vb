@@ -45,36 +45,30 @@ Public Class ucBase
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         MyBase.OnPaint(e)
 
-        Dim clr As System.Drawing.Color
         Dim pen As System.Drawing.Pen
         Dim p1, p2 As System.Drawing.Point
 
-        clr = Color.LightGray
-        pen = New Pen(clr, 1)
+        pen = New Pen(Color.LightGray, 1)
         p1 = New Point(ProgramTitle1.Left, PanelTitle.Height)
         p2 = New Point(_Width, PanelTitle.Height)
         e.Graphics.DrawLine(pen, p1, p2)
         pen.Dispose()
 
-        clr = Color.LightGray
-        pen = New Pen(clr, 1)
+        pen = New Pen(Color.LightGray, 1)
         p1 = New Point(ProgramTitle1.Left, PanelTitle.Height)
         p2 = New Point(ProgramTitle1.Left, _Height)
         e.Graphics.DrawLine(pen, p1, p2)
         pen.Dispose()
 
-        clr = Color.DarkBlue
-        pen = New Pen(clr, 1)
+        pen = New Pen(Color.DarkBlue, 1)
         p1 = New Point(ProgramTitle1.Left, _Height)
         p2 = New Point(_Width, _Height)
         e.Graphics.DrawLine(pen, p1, p2)
         pen.Dispose()
 
-        clr = SystemColors.Control
         Dim pixelOffset As Integer = 1
 
-        clr = Color.LightSteelBlue
-        pen = New Pen(clr, 1)
+        pen = New Pen(Color.LightSteelBlue, 1)
         p1 = New Point(ProgramTitle1.Left + pixelOffset, _Height + pixelOffset)
         p2 = New Point(_Width + pixelOffset, _Height + pixelOffset)
         e.Graphics.DrawLine(pen, p1, p2)
@@ -82,32 +76,28 @@ Public Class ucBase
 
         pixelOffset = 2
 
-        clr = Color.LightSteelBlue
-        pen = New Pen(clr, 1)
+        pen = New Pen(Color.LightSteelBlue, 1)
         p1 = New Point(ProgramTitle1.Left + pixelOffset, _Height + pixelOffset)
         p2 = New Point(_Width + pixelOffset, _Height + pixelOffset)
         e.Graphics.DrawLine(pen, p1, p2)
         pen.Dispose()
 
 
-        clr = Color.DarkBlue
-        pen = New Pen(clr, 1)
+        pen = New Pen(Color.DarkBlue, 1)
         p1 = New Point(_Width, PanelTitle.Height)
         p2 = New Point(_Width, _Height)
         e.Graphics.DrawLine(pen, p1, p2)
         pen.Dispose()
 
         pixelOffset = 1
-        clr = Color.LightSteelBlue
-        pen = New Pen(clr, 1)
-        p1 = New Point(_Width + 1, PanelTitle.Height + pixelOffset)
-        p2 = New Point(_Width + 1, _Height + pixelOffset)
+        pen = New Pen(Color.LightSteelBlue, 1)
+        p1 = New Point(_Width + pixelOffset, PanelTitle.Height + pixelOffset)
+        p2 = New Point(_Width + pixelOffset, _Height + pixelOffset)
         e.Graphics.DrawLine(pen, p1, p2)
         pen.Dispose()
 
         pixelOffset = 2
-        clr = Color.LightSteelBlue
-        pen = New Pen(clr, 1)
+        pen = New Pen(Color.LightSteelBlue, 1)
         p1 = New Point(_Width + pixelOffset, PanelTitle.Height + pixelOffset)
         p2 = New Point(_Width + pixelOffset, _Height + pixelOffset)
         e.Graphics.DrawLine(pen, p1, p2)
