@@ -27,7 +27,7 @@ Public Class AppRun
         Dim userId As String
         ' Any result other than Yes leaves userId as Nothing.
         If frmLogin.ShowDialog = System.Windows.Forms.DialogResult.Yes Then
-            userId = CStr(frmLogin.CurrUserID)
+            userId = frmLogin.CurrUserID
         End If
         frmLogin.Close()
         frmLogin.Dispose()

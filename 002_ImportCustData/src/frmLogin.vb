@@ -30,7 +30,7 @@ Partial Public Class frmLogin
     ''' Holds Nothing until a login succeeds; LoginSystem reads it only after the dialog returns
     ''' Yes.
     ''' </summary>
-    Friend ReadOnly Property CurrUserID()
+    Friend ReadOnly Property CurrUserID() As String
         Get
             Return _currUserID
         End Get

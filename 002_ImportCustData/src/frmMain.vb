@@ -17,13 +17,10 @@ Partial Public Class frmMain
 
     Private Sub butImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butImport.Click
         Dim ieHp As New ImportEmail.Helper
-        Dim rt As Boolean
         ' The form stays hidden while the import runs and is shown again afterwards; the result of
         ' Start is not used.
         Me.Hide()
-        rt = ieHp.Start
-        If rt = True Then
-        End If
+        ieHp.Start()
         Me.Show()
     End Sub
 

@@ -22,8 +22,8 @@ Public Class frmChooseSource
 
         ' The index is cast straight to DataSourceType, so the list item order must match the enum
         ' values.
-        SetInfo.SelectDataSource = CType(CShort(Me.ListBox1.SelectedIndex), DataSourceType)
-        Select Case CType(CShort(Me.ListBox1.SelectedIndex), DataSourceType)
+        SetInfo.SelectDataSource = CType(Me.ListBox1.SelectedIndex, DataSourceType)
+        Select Case CType(Me.ListBox1.SelectedIndex, DataSourceType)
             Case DataSourceType.SQLServer
                 Me.ActionForm = GetType(frmSQLServer1)
             Case DataSourceType.Access
@@ -33,7 +33,7 @@ Public Class frmChooseSource
             Case DataSourceType.Text
                 Me.ActionForm = GetType(frmText1)
         End Select
-        SetInfo.SelectDataSource = CType(CShort(Me.ListBox1.SelectedIndex), DataSourceType)
+        SetInfo.SelectDataSource = CType(Me.ListBox1.SelectedIndex, DataSourceType)
 
     End Sub
 End Class

@@ -58,7 +58,6 @@ Public Class frmExcel1
 
     Private Sub butTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butTest.Click
         If TestConnection() Then
-            Dim strFileName As String = txtFileName.Text
             Dim strMsg As String = "測試連線 Excel工作表成功."
 
             MessageBox.Show(strMsg, "訊息", MessageBoxButtons.OK, MessageBoxIcon.Information)

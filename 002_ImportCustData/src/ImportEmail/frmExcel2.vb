@@ -110,9 +110,6 @@ Public Class frmExcel2
         Me.Size = New Size(616, 400)
 
         Me.connectionString = SetInfo.List.Item("ConnectionString").ToString()
-        Dim helper As New ExcelHelper
-        helper.Parse(Me.connectionString)
-        Dim Path As String = helper.FileName
         Dim tableName As String = SetInfo.List.Item("SheetName").ToString()
 
         Me.DataGrid1.GenerateTableStyles()
