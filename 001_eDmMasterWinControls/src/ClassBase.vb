@@ -69,7 +69,7 @@ End Class
 Public Class MyDataGrid
     Inherits DataGrid
 
-    Private Sub SetSkill()
+    Private Sub SetSkin()
         Me.AlternatingBackColor = Color.Lavender
         Me.BackColor = Color.WhiteSmoke
         Me.BackgroundColor = Color.WhiteSmoke
@@ -92,7 +92,7 @@ Public Class MyDataGrid
         Me.SelectionForeColor = Color.WhiteSmoke
     End Sub
     Public Sub New()
-        SetSkill()
+        SetSkin()
     End Sub
 
     ''' <summary>
@@ -116,7 +116,7 @@ Public Class MyDataGrid
     ''' headers here are 30 wide, against 25 at grid level.
     ''' </summary>
     Public Sub GenerateTableStyles()
-        SetSkill()
+        SetSkin()
         Dim DataGridTableStyle1 As DataGridTableStyle
         For Each DataGridTableStyle1 In Me.TableStyles
             DataGridTableStyle1.AllowSorting = False
