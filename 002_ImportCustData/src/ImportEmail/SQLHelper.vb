@@ -156,8 +156,8 @@ Public Class SQLHelper
         com.Parameters.Add(New SqlParameter("@User_Name", SqlDbType.NVarChar, 50))
         com.Parameters("@Group_ID").Value = GroupID
 
-        Dim H As Integer
-        Dim bFase As Boolean = False
+        Dim affected As Integer
+        Dim bFailed As Boolean = False
         Dim Email, UserName As String
         Try
             SqlCon.Open()
@@ -176,9 +176,9 @@ Public Class SQLHelper
                     UserName = sourceTable.Rows(I).Item("User").ToString
                     com.Parameters("@User_Email").Value = Email
                     com.Parameters("@User_Name").Value = UserName
-                    H = com.ExecuteNonQuery()
+                    affected = com.ExecuteNonQuery()
                     ' A row counts only when the procedure reports at least one affected row.
-                    If H > 0 Then
+                    If affected > 0 Then
                         IResult += 1
                     End If
                 End If
@@ -191,11 +191,11 @@ Public Class SQLHelper
                 trans.Rollback()
             End If
             MessageBox.Show("匯入資料發生錯誤 !" & ControlChars.CrLf & ex1.Message, "訊息", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            bFase = True
+            bFailed = True
         Finally
             SqlCon.Close()
         End Try
-        If bFase Then
+        If bFailed Then
             Return -1
         Else
             Return IResult
@@ -213,8 +213,8 @@ Public Class SQLHelper
         Dim SqlCon As New SqlConnection(ConfigurationSettings.AppSettings("ConnectSQLString"))
         Dim com As New SqlCommand("sp_ImportCustData", SqlCon)
         com.CommandType = CommandType.StoredProcedure
-        Dim H As Integer
-        Dim bFase As Boolean = False
+        Dim affected As Integer
+        Dim bFailed As Boolean = False
         ' Open is outside the Try, so a failure to connect throws to the caller instead of
         ' returning -1.
         SqlCon.Open()
@@ -239,8 +239,8 @@ Public Class SQLHelper
                     ' A row whose insert throws is left uncounted, and the loop moves to the next
                     ' row.
                     Try
-                        H = com.ExecuteNonQuery()
-                        If H > 0 Then
+                        affected = com.ExecuteNonQuery()
+                        If affected > 0 Then
                             IResult += 1
                         End If
                     Catch ex1 As Exception
@@ -250,12 +250,12 @@ Public Class SQLHelper
             Next
         Catch ex As Exception
             MessageBox.Show("匯入資料發生錯誤 !" & ControlChars.CrLf & ex.Message, "訊息", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            bFase = True
+            bFailed = True
         Finally
             SqlCon.Close()
         End Try
         ' -1 tells frmText3 that an error message has already been shown.
-        If bFase Then
+        If bFailed Then
             Return -1
         Else
             Return IResult

@@ -98,9 +98,9 @@ Partial Public Class frmAccess3
         dataAdapt.Fill(dataSet, "Source")
 
         Dim targetDataTable As DataTable = dataSet.Tables(0)
-        Dim SDispatch As New SQLHelper
+        Dim dbHelper As New SQLHelper
 
-        Dim rValue As Integer = SDispatch.TranserData(targetDataTable, Me.ProgressBar1, Me.lbProcess)
+        Dim rValue As Integer = dbHelper.TranserData(targetDataTable, Me.ProgressBar1, Me.lbProcess)
 
         ' A negative count means the transfer failed, so the summary and message are skipped.
         If rValue < 0 Then

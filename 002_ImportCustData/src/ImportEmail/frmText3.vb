@@ -44,28 +44,28 @@ Public Class frmText3
         colAddress1 = Convert.ToInt32(SetInfo.Address1) - 1
         colAddress2 = Convert.ToInt32(SetInfo.Address2) - 1
 
-        Dim Helper As New TextHelper
-        Helper.FileName = FilePath
-        Helper.Delimiter = QT
-        Dim Result(,) As String = Helper.Retrieve()
+        Dim objText As New TextHelper
+        objText.FileName = FilePath
+        objText.Delimiter = QT
+        Dim Result(,) As String = objText.Retrieve()
         ' Retrieve returns an array indexed [field, line], so dimension 0 is the field count minus
         ' 1.
-        Dim Matric As Integer = Result.GetUpperBound(0)
-        Dim I As Integer = Result.GetUpperBound(1)
-        Dim J As DataTable = New DataTable
+        Dim lastField As Integer = Result.GetUpperBound(0)
+        Dim lastLine As Integer = Result.GetUpperBound(1)
+        Dim dtFile As DataTable = New DataTable
         ' Columns are named "0", "1", … so that they can be addressed by the indexes computed
         ' above.
-        For R As Integer = 0 To Matric
-            J.Columns.Add(R.ToString)
+        For R As Integer = 0 To lastField
+            dtFile.Columns.Add(R.ToString)
         Next
 
         Dim DR As DataRow
-        For II As Integer = 0 To I
-            DR = J.NewRow
-            For RR As Integer = 0 To Matric
+        For II As Integer = 0 To lastLine
+            DR = dtFile.NewRow
+            For RR As Integer = 0 To lastField
                 DR(RR) = Result(RR, II)
             Next
-            J.Rows.Add(DR)
+            dtFile.Rows.Add(DR)
         Next
 
         Dim Tb As New DataTable
@@ -78,15 +78,15 @@ Public Class frmText3
         Tb.Columns.Add("Address1", GetType(String))
         Tb.Columns.Add("Address2", GetType(String))
         ' Maps the chosen fields onto the column names SQLHelper expects.
-        For R As Integer = 0 To J.Rows.Count - 1
-            Tb.Rows.Add(New Object() {If(colCustomerID >= 0, J.Rows(R).Item(colCustomerID), ""), _
-                                                        If(colCustomerName >= 0, J.Rows(R).Item(colCustomerName), ""), _
-                                                        If(colTEL1 >= 0, J.Rows(R).Item(colTEL1), ""), _
-                                                        If(colTEL2 >= 0, J.Rows(R).Item(colTEL2), ""), _
-                                                        If(colMobile >= 0, J.Rows(R).Item(colMobile), ""), _
-                                                        If(colEmail >= 0, J.Rows(R).Item(colEmail), ""), _
-                                                        If(colAddress1 >= 0, J.Rows(R).Item(colAddress1), ""), _
-                                                        If(colAddress2 >= 0, J.Rows(R).Item(colAddress2), "")})
+        For R As Integer = 0 To dtFile.Rows.Count - 1
+            Tb.Rows.Add(New Object() {If(colCustomerID >= 0, dtFile.Rows(R).Item(colCustomerID), ""), _
+                                                        If(colCustomerName >= 0, dtFile.Rows(R).Item(colCustomerName), ""), _
+                                                        If(colTEL1 >= 0, dtFile.Rows(R).Item(colTEL1), ""), _
+                                                        If(colTEL2 >= 0, dtFile.Rows(R).Item(colTEL2), ""), _
+                                                        If(colMobile >= 0, dtFile.Rows(R).Item(colMobile), ""), _
+                                                        If(colEmail >= 0, dtFile.Rows(R).Item(colEmail), ""), _
+                                                        If(colAddress1 >= 0, dtFile.Rows(R).Item(colAddress1), ""), _
+                                                        If(colAddress2 >= 0, dtFile.Rows(R).Item(colAddress2), "")})
         Next
         Dim dbHelper As New SQLHelper
         Dim iCount As Integer = dbHelper.TranserData(Tb, ProgressBar1, lbProcess)
